@@ -1,0 +1,8 @@
+Module modProcesses
+    ''' <summary>
+    ''' Module name for error log entries.
+    ''' </summary>
+    Private msModuleName As String = "modProcesses"
+
+
+End Module
