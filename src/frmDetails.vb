@@ -97,6 +97,10 @@ Public Class frmDetails
         End Try
     End Sub
 
+    Private Sub cmdRefresh_Click(sender As System.Object, e As System.EventArgs) Handles cmdRefresh.Click
+        LoadTheList()
+    End Sub
+
     Private Sub ListView1_Click(sender As Object, e As EventArgs) Handles ListView1.Click
         SetDetails()
     End Sub

@@ -498,7 +498,7 @@ Public Class frmMain
         Try
             Me.Cursor = Cursors.WaitCursor
 
-            Dim oD As New Downloader_class("https://updates.example/zips/Tools/ProcessLogger/ProcessLogger_Update.exe", msTargetForDownloadUpdateFile, Me.ProgressBar1, Me.lblStatus, True, True, False)
+            Dim oD As New Downloader_class(System.Configuration.ConfigurationManager.AppSettings("UpdateURL"), msTargetForDownloadUpdateFile, Me.ProgressBar1, Me.lblStatus, True, True, False)
 
 
             oD = Nothing

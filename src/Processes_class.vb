@@ -1,0 +1,2 @@
+Public Class Processes_class
+End Class
