@@ -172,15 +172,15 @@ Public Class frmMain
 
             ListView1.ResumeLayout()
 
-
-            lblListCount.Text = ListView1.Items.Count
-
             'sort:
             SortMyListViewByColumn(ListView1, 3, False, True)
 
             ' Runs after the sort, so rows stay ordered by the padded raw values while the column
             ' now shows each row's share.
             RecalculateTheList()
+
+            ' Counted after the "_Total" row is removed, so the count matches the rows shown.
+            lblListCount.Text = ListView1.Items.Count
 
             searcher = Nothing
 

@@ -1,7 +1,6 @@
 ' Stand-in for WMI (System.Management), a Windows service. Compiled into the program off Windows
 ' only. It holds just the members that the program calls and answers the two queries it sends
 ' from Linux's /proc.
-Imports System.Collections.Generic
 Imports System.IO
 Imports System.Text.RegularExpressions
 

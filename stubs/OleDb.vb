@@ -2,7 +2,6 @@
 ' which is Windows-only. Compiled into the program off Windows only. It holds just the members
 ' that the program calls and hands the work on to SQLite through Mono.Data.Sqlite, on the file
 ' named by "Data Source=" in the connection string.
-Imports System.Collections.Generic
 Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 
