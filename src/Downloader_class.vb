@@ -3,7 +3,6 @@
 ''' runs inside New, so the caller can close its window right after.
 ''' </summary>
 Public Class Downloader_class
-    Private msModuleName As String = "Downloader_class"
     Private mProgressBar As ToolStripProgressBar
     Private mbDone As Boolean = False
     Private mError As Exception = Nothing
@@ -40,8 +39,9 @@ Public Class Downloader_class
             End If
 
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "New", ex.Message, Erl())
+            ' The caller's Catch writes the error to the log and keeps its window open.
             plblStatus.Text = "Error: " & ex.Message
+            Throw
         End Try
     End Sub
 

@@ -38,20 +38,20 @@ Public Class ButtonsTests
     End Sub
 
     <Fact>
-    Public Sub AFailedUpdateIsLoggedAndShownAndStartsNothing()
+    Public Sub AFailedUpdateIsLoggedAndShownStartsNothingAndKeepsTheWindow()
         Dim iLogLength As Integer = ErrorLogText().Length
-        Dim sStatus As String = ""
+        Dim oMain As Global.ProcessLogger.frmMain = Nothing
         File.Delete(msTarget)
 
         OnUi(Sub()
-                 Dim oMain As Global.ProcessLogger.frmMain = ShowNewMainWindow()
+                 oMain = ShowNewMainWindow()
                  oMain.cmdUpdate.PerformClick()
-                 sStatus = oMain.lblStatus.Text
              End Sub)
 
-        Assert.StartsWith("Error: ", sStatus)
+        Assert.StartsWith("Error: ", oMain.lblStatus.Text)
+        Assert.False(oMain.IsDisposed)
         Dim sEntries As String = ErrorLogText().Substring(iLogLength)
-        Assert.Contains("Module Name: Downloader_class", sEntries)
+        Assert.Contains("Module Name: frmMain" & vbNewLine & "Routine: cmdUpdate_Click", sEntries)
         ' A try to start the missing file would have written a second entry.
         Assert.Single(Text.RegularExpressions.Regex.Matches(sEntries, "Module Name:").Cast(Of Object))
     End Sub

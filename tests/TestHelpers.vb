@@ -95,20 +95,22 @@ Module TestHelpers
     End Function
 
     ''' <summary>
-    ''' Watches, from before the step that starts it, for a process whose command line holds the text.
+    ''' Watches, from before the step that starts it, for a new process whose command line holds the
+    ''' text. Only processes that were not there at the start are read, so that a short one is seen.
     ''' </summary>
     Public Function WatchForProcess(ByVal sCommandLinePart As String) As Task(Of Boolean)
+        Dim oOld As New HashSet(Of String)(Directory.GetDirectories("/proc"))
         Return Task.Run(Function()
-                                  Dim oWatch As Stopwatch = Stopwatch.StartNew()
-                                  Do While oWatch.ElapsedMilliseconds < 20000
-                                      For Each sDir As String In Directory.GetDirectories("/proc")
-                                          Try
-                                              If File.ReadAllText(sDir & "/cmdline").Contains(sCommandLinePart) Then Return True
-                                          Catch ex As IOException
-                                          End Try
-                                      Next
-                                  Loop
-                                  Return False
-                              End Function)
+                            Dim oWatch As Stopwatch = Stopwatch.StartNew()
+                            Do While oWatch.ElapsedMilliseconds < 20000
+                                For Each sDir As String In Directory.GetDirectories("/proc").Where(Function(d) Not oOld.Contains(d))
+                                    Try
+                                        If File.ReadAllText(sDir & "/cmdline").Contains(sCommandLinePart) Then Return True
+                                    Catch ex As IOException
+                                    End Try
+                                Next
+                            Loop
+                            Return False
+                        End Function)
     End Function
 End Module
