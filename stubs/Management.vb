@@ -58,7 +58,6 @@ Namespace Global.System.Management
                 Try
                     Dim oObject As New ManagementObject
                     oObject("ProcessId") = CUInt(sPid)
-                    oObject("Name") = File.ReadAllText("/proc/" & sPid & "/comm").Trim
                     oObject("CommandLine") = File.ReadAllText("/proc/" & sPid & "/cmdline").TrimEnd(ChrW(0)).Replace(ChrW(0), " ")
                     oObjects.Add(oObject)
                 Catch ex As IOException
