@@ -43,8 +43,8 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Public Function AddWithValue(ByVal sName As String, ByVal oValue As Object) As OleDbParameter
-            Dim oParameter As OleDbParameter = Add(sName, OleDbType.Date)
-            oParameter.Value = oValue
+            Dim oParameter As New OleDbParameter With {.Value = oValue}
+            Add(oParameter)
             Return oParameter
         End Function
     End Class
