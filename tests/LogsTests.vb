@@ -57,8 +57,8 @@ Public Class LogsTests
                  oLogs.LoadTheForm(0, Forms.frmMain)
                  Assert.Equal(11, oLogs.ListView1.Items.Count)
 
-                 Raise(oLogs.txtTo, "OnClick", EventArgs.Empty)
-                 Raise(oLogs.txtTo, "OnDoubleClick", EventArgs.Empty)
+                 Raise(oLogs.txtTo.TextBox, "OnClick", EventArgs.Empty)
+                 Raise(oLogs.txtTo.TextBox, "OnDoubleClick", EventArgs.Empty)
                  Assert.True(oLogs.GroupBoxDateTime.Visible)
                  oLogs.MonthCalendar1.SetDate(Today.AddDays(-1))
                  Assert.Equal(Format(Today.AddDays(-1), "yyyy-MM-dd") & " 23:59:59", oLogs.txtTo.Text)
