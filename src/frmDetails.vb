@@ -67,6 +67,7 @@ Public Class frmDetails
             WriteToErrorLog(msModuleName, "LoadTheList", ex.Message, iLine)
         Finally
             Me.Cursor = Cursors.Default
+            If RS IsNot Nothing Then RS.Close()
             RS = Nothing
             RsCmd.Dispose()
             RsCmd = Nothing

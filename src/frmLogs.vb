@@ -26,6 +26,7 @@ Public Class frmLogs
             Me.Show()
 
             LoadTheList()
+            LoadTheForm = True
 
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "LoadTheForm", ex.Message, Erl)
@@ -106,6 +107,7 @@ Public Class frmLogs
 
         Finally
             Me.Cursor = Cursors.Default
+            If rs IsNot Nothing Then rs.Close()
             rs = Nothing
             cmd.Dispose()
             cmd = Nothing
@@ -122,11 +124,12 @@ Public Class frmLogs
 
     Private Sub txtFrom_DoubleClick(sender As Object, e As System.EventArgs) Handles txtFrom.DoubleClick
         ' Setting the calendar and the time picker raises DateChanged and ValueChanged, which
-        ' rewrite the box chosen by bSetFrom. The time is set last, so the final text holds both
-        ' the chosen date and time.
-        MonthCalendar1.SelectionStart = Format(CDate(txtFrom.Text), "yyyy-MM-dd")
+        ' rewrite the box chosen by bSetFrom. The box is read before either is set, and the time is
+        ' set last, so the final text holds both the chosen date and time.
+        Dim dFrom As Date = CDate(txtFrom.Text)
+        MonthCalendar1.SelectionStart = Format(dFrom, "yyyy-MM-dd")
         ' Only the time part of dtTime is read back, so any fixed date works here.
-        dtTime.Value = CDate("2000-01-01 " & Format(CDate(txtFrom.Text), "HH:mm:ss"))
+        dtTime.Value = CDate("2000-01-01 " & Format(dFrom, "HH:mm:ss"))
         GroupBoxDateTime.Visible = True
 
     End Sub
@@ -136,8 +139,9 @@ Public Class frmLogs
     End Sub
 
     Private Sub txtTo_DoubleClick(sender As Object, e As System.EventArgs) Handles txtTo.DoubleClick
-        MonthCalendar1.SelectionStart = Format(CDate(txtTo.Text), "yyyy-MM-dd")
-        dtTime.Value = CDate("2000-01-01 " & Format(CDate(txtTo.Text), "HH:mm:ss"))
+        Dim dTo As Date = CDate(txtTo.Text)
+        MonthCalendar1.SelectionStart = Format(dTo, "yyyy-MM-dd")
+        dtTime.Value = CDate("2000-01-01 " & Format(dTo, "HH:mm:ss"))
         GroupBoxDateTime.Visible = True
     End Sub
 

@@ -303,7 +303,9 @@ Public Class frmMain
         rect.Width = pListView.Columns(ColumnIndex).Width
 
         If ColumnIndex > 0 Then
-            rect.X += pListView.Columns(ColumnIndex - 1).Width
+            For i As Integer = 0 To ColumnIndex - 1
+                rect.X += pListView.Columns(i).Width
+            Next
         End If
 
 
@@ -469,7 +471,7 @@ Public Class frmMain
             Dim oP As New Processes_class
 
             For Each li2 As Process In Process.GetProcesses
-                If li2.Id = 0 Then
+                If li2.Id = 0 And CDbl(li.Text) = 0 Then
                     li.Text = 0
                     li.SubItems(2).Text = ""
                 Else

@@ -63,7 +63,7 @@ Module modControls
             If IsNumeric(oValue) Then
                 dReturnValue = CDbl(oValue)
             Else
-                If ValueIfNull <> "" Then
+                If CStr(ValueIfNull) <> "" Then
                     dReturnValue = ValueIfNull
                 End If
             End If

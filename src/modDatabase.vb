@@ -198,9 +198,11 @@ Public Module modDatabase
             End If
         Catch ex As Exception
             Debug.Print(ex.Message)
+            Throw
         Finally
             MyCommand.Dispose()
             MyCommand = Nothing
+            If dr IsNot Nothing Then dr.Close()
             dr = Nothing
         End Try
 
@@ -218,6 +220,7 @@ Public Module modDatabase
             sReturnValue = MakeZeroIfNull(MyCommand.ExecuteScalar, "")
         Catch ex As Exception
             Debug.Print(ex.Message)
+            Throw
         End Try
 
         Return sReturnValue

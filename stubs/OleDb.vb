@@ -138,5 +138,11 @@ Namespace Global.System.Data.OleDb
                 Return mTable.Rows(miRow)(sName)
             End Get
         End Property
+
+        ''' <summary>
+        ''' The rows were read at once, so no statement is left to release.
+        ''' </summary>
+        Public Sub Close()
+        End Sub
     End Class
 End Namespace

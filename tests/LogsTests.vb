@@ -57,11 +57,15 @@ Public Class LogsTests
                  oLogs.LoadTheForm(0, Forms.frmMain)
                  Assert.Equal(11, oLogs.ListView1.Items.Count)
 
+                 ' A day and a time that the calendar and the time picker do not hold yet.
+                 Dim sTo As String = Format(Today.AddDays(-2), "yyyy-MM-dd") & " 12:34:56"
+                 oLogs.txtTo.Text = sTo
                  Raise(oLogs.txtTo.TextBox, "OnClick", EventArgs.Empty)
                  Raise(oLogs.txtTo.TextBox, "OnDoubleClick", EventArgs.Empty)
                  Assert.True(oLogs.GroupBoxDateTime.Visible)
+                 Assert.Equal(sTo, oLogs.txtTo.Text)
                  oLogs.MonthCalendar1.SetDate(Today.AddDays(-1))
-                 Assert.Equal(Format(Today.AddDays(-1), "yyyy-MM-dd") & " 23:59:59", oLogs.txtTo.Text)
+                 Assert.Equal(Format(Today.AddDays(-1), "yyyy-MM-dd") & " 12:34:56", oLogs.txtTo.Text)
 
                  oLogs.cmdDateTimeOK.PerformClick()
                  Assert.False(oLogs.GroupBoxDateTime.Visible)

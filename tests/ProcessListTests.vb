@@ -21,6 +21,8 @@ Public Class ProcessListTests
                          Assert.DoesNotContain(oList.Items.Cast(Of ListViewItem), Function(oItem) oItem.SubItems(1).Text = "_Total")
                          Assert.Equal(Shares(oList).OrderByDescending(Function(i) i), Shares(oList))
                          Assert.Equal(oList.Items.Count.ToString, Forms.frmMain.lblListCount.Text)
+                         ' Text that is not a number gives the caller's numeric fallback.
+                         Assert.Equal(5.0, MakeZeroIfNull("n/a", 5))
                      End Sub)
             Finally
                 oBusy.Kill()
