@@ -9,11 +9,11 @@ Public Class frmMain
     Private miSeconds As Integer = 60
     Private msTargetForDownloadUpdateFile As String = My.Application.Info.DirectoryPath & "\ProcessLogger_Install.exe"
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerTime.Tick
+    Private Sub TimerTime_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerTime.Tick
         Try
             lblTime.Text = Format(Now(), "yyyy-MM-dd HH:mm:ss")
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "Timer1_Tick", ex.Message, Erl())
+            WriteToErrorLog(msModuleName, "TimerTime_Tick", ex.Message, Erl())
         End Try
     End Sub
 
@@ -46,7 +46,7 @@ Public Class frmMain
         Try
             If ListView1.Items.Count > 0 Then ListView1.Items.Clear()
 
-            For Each li As Process In Process.GetProcesses
+            For Each oProcess As Process In Process.GetProcesses
 
                 Counter += 1
 
@@ -55,18 +55,18 @@ Public Class frmMain
                 End If
 
 
-                If li.Id = 0 Then
+                If oProcess.Id = 0 Then
 
                 Else
                     Dim Lvi As New ListViewItem
-                    Dim DateString As String
+                    Dim sPaddedTime As String
 
-                    Lvi.Text = li.Id
-                    Lvi.SubItems.Add(li.ProcessName)
-                    Lvi.SubItems.Add(li.StartTime)
+                    Lvi.Text = oProcess.Id
+                    Lvi.SubItems.Add(oProcess.ProcessName)
+                    Lvi.SubItems.Add(oProcess.StartTime)
                     ' Pads to 20 digits so that text order in column 3 matches numeric order.
-                    DateString = "00000000000000000000" & li.TotalProcessorTime.Milliseconds.ToString
-                    Lvi.SubItems.Add(DateString.Substring(DateString.Length - 20))
+                    sPaddedTime = "00000000000000000000" & oProcess.TotalProcessorTime.Milliseconds.ToString
+                    Lvi.SubItems.Add(sPaddedTime.Substring(sPaddedTime.Length - 20))
 
                     ListView1.Items.Add(Lvi)
                 End If
@@ -137,7 +137,7 @@ Public Class frmMain
             SumPercentProcessorTime = 0
 
             Dim searcher As New ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_PerfFormattedData_PerfProc_Process")
-            Dim strOwner As String
+            Dim sPaddedCpu As String
 
             For Each queryObj As ManagementObject In searcher.Get
                 Dim PercentProcessorTime = MakeZeroIfNull(queryObj("PercentProcessorTime"), "")
@@ -159,8 +159,8 @@ Public Class frmMain
                     ' Pads the raw value to six digits so that text order in column 3 follows
                     ' numeric order: 7 becomes "000007" and 123 becomes "000123". A value longer
                     ' than six digits keeps only its last six.
-                    strOwner = "00000000" & queryObj("PercentProcessorTime")
-                    Lvi.SubItems.Add(strOwner.Substring(strOwner.Length - 6))
+                    sPaddedCpu = "00000000" & queryObj("PercentProcessorTime")
+                    Lvi.SubItems.Add(sPaddedCpu.Substring(sPaddedCpu.Length - 6))
 
                     Lvi.SubItems.Add(GetCommandLineOfProcess(CLng(Lvi.Text)))
 
@@ -327,7 +327,7 @@ Public Class frmMain
 
             ' The header row goes in first, and its ID links every tblLog row of this snapshot. If
             ' it fails, nothing from the snapshot is saved.
-            If AddDatAndTimeRow(tblDateAndTime_ID) Then
+            If AddDateAndTimeRow(tblDateAndTime_ID) Then
                 For Each li As ListViewItem In ListView1.Items
                     ' A failed row is logged inside AddProcessToDatabase, and the loop goes on to
                     ' the next row.
@@ -381,7 +381,7 @@ Public Class frmMain
         Return bRtn
     End Function
 
-    Public Function AddDatAndTimeRow(ByRef ReturnID As Int64) As Boolean
+    Public Function AddDateAndTimeRow(ByRef ReturnID As Int64) As Boolean
         Dim bRtn As Boolean = False
 
         Dim cmd As New OleDb.OleDbCommand
@@ -405,7 +405,7 @@ Public Class frmMain
             bRtn = True
 
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "AddDatAndTimeRow", ex.Message, Erl())
+            WriteToErrorLog(msModuleName, "AddDateAndTimeRow", ex.Message, Erl())
             bRtn = False
         Finally
             cmd.Dispose()
@@ -470,20 +470,20 @@ Public Class frmMain
         Try
             Dim oP As New Processes_class
 
-            For Each li2 As Process In Process.GetProcesses
-                If li2.Id = 0 And CDbl(li.Text) = 0 Then
+            For Each oProcess As Process In Process.GetProcesses
+                If oProcess.Id = 0 And CDbl(li.Text) = 0 Then
                     li.Text = 0
                     li.SubItems(2).Text = ""
                 Else
-                    If li2.Id = CDbl(li.Text) Then
+                    If oProcess.Id = CDbl(li.Text) Then
                         ' StartTime can throw for processes the user may not read. The catch then
                         ' ends the scan and leaves the start time blank.
-                        li.SubItems(2).Text = li2.StartTime
+                        li.SubItems(2).Text = oProcess.StartTime
                         Exit For
                     End If
                 End If
 
-            Next li2
+            Next oProcess
 
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "FillInTheBlanks", ex.Message, Erl())

@@ -10,7 +10,7 @@ Public Class LogsTests
         EmptyTheDatabase()
         ConnectToDatabase(db)
         Dim lID As Long = 0
-        Forms.frmMain.AddDatAndTimeRow(lID)
+        Forms.frmMain.AddDateAndTimeRow(lID)
         Dim oRows As New List(Of String()) From {New String() {"0", "Idle", "90"}, New String() {"11", "busy", "60"}, New String() {"12", "quiet", "03"}}
         For i As Integer = 1 To 10
             oRows.Add(New String() {CStr(100 + i), "worker", "70"})
