@@ -125,7 +125,6 @@ Public Class frmMain
 
     Private Function LoadTheList() As String
         Dim sRtn As String = ""
-        Dim SumPercentProcessorTime As Double
 
         Try
 
@@ -133,8 +132,6 @@ Public Class frmMain
             ListView1.Items.Clear()
 
             Dim Lvi As ListViewItem
-
-            SumPercentProcessorTime = 0
 
             Dim searcher As New ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_PerfFormattedData_PerfProc_Process")
             Dim sPaddedCpu As String
@@ -153,8 +150,6 @@ Public Class frmMain
                     ' at index 3 and the command line at index 4, which AddProcessToDatabase
                     ' relies on.
                     Lvi.SubItems.Add("")
-
-                    SumPercentProcessorTime = MakeZeroIfNull(queryObj("PercentProcessorTime"), "")
 
                     ' Pads the raw value to six digits so that text order in column 3 follows
                     ' numeric order: 7 becomes "000007" and 123 becomes "000123". A value longer
@@ -468,8 +463,6 @@ Public Class frmMain
 
     Private Sub FillInTheBlanks(ByRef li As ListViewItem)
         Try
-            Dim oP As New Processes_class
-
             For Each oProcess As Process In Process.GetProcesses
                 If oProcess.Id = 0 And CDbl(li.Text) = 0 Then
                     li.Text = 0

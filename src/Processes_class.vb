@@ -1,2 +1,0 @@
-Public Class Processes_class
-End Class
