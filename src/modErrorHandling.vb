@@ -11,7 +11,7 @@ Module modErrorHandling
     ''' Catches its own errors and returns False, so calls from inside other Catch blocks never
     ''' raise again. Each entry ends with a dashed line and blank lines.
     ''' </summary>
-    Public Function WriteToErrorLog(ByVal sModulemName As String, ByVal sRoutine As String, ByVal sText As String, Optional ByVal ERL As Long = 0) As Boolean
+    Public Function WriteToErrorLog(ByVal sModuleName As String, ByVal sRoutine As String, ByVal sText As String, Optional ByVal ERL As Long = 0) As Boolean
         Dim bReturnValue As Boolean = False
 
         Try
@@ -21,7 +21,7 @@ Module modErrorHandling
             Dim sWriteText As String = ""
 
             sWriteText = sWriteText & "Date/Time: " & Format(Now, "yyyy-MM-dd HH:mm:ss") & vbNewLine
-            sWriteText = sWriteText & "Module Name: " & sModulemName & vbNewLine
+            sWriteText = sWriteText & "Module Name: " & sModuleName & vbNewLine
             sWriteText = sWriteText & "Routine: " & sRoutine & vbNewLine
             sWriteText = sWriteText & "Line Number: " & ERL & vbNewLine
             sWriteText = sWriteText & "Message: " & sText & vbNewLine
