@@ -210,20 +210,20 @@ Public Module modDatabase
     End Function
 
     Public Function GetIdFromCommand(ByRef MyCommand As Object) As Long
-        Dim sReturnValue As String = 0
+        Dim lReturnValue As Long = 0
 
         Try
             Dim strSQL As String = "Select @@Identity"
 
             MyCommand.CommandText = strSQL
 
-            sReturnValue = MakeZeroIfNull(MyCommand.ExecuteScalar, "")
+            lReturnValue = MakeZeroIfNull(MyCommand.ExecuteScalar, "")
         Catch ex As Exception
             Debug.Print(ex.Message)
             Throw
         End Try
 
-        Return sReturnValue
+        Return lReturnValue
     End Function
 
     ''' <summary>
